@@ -148,7 +148,7 @@ Module GlobalModule
                             If ext = Imaging.ImageFormat.Jpeg.ToString.ToLower Then ext = "jpg"
                             ' The name has 16 digits down to hundredths of a second. Two saves
                             ' within one hundredth would use the same path.
-                            resultImage.Save(AppSettings.AutoSaveDirectory.FullName & "\" & Now.ToString("yyyyMMddHHmmssff") & "." & ext, AppSettings.AutoSaveFormat)
+                            resultImage.Save(IO.Path.Combine(AppSettings.AutoSaveDirectory.FullName, Now.ToString("yyyyMMddHHmmssff") & "." & ext), AppSettings.AutoSaveFormat)
                         End If
                     End If
                 End If

@@ -1,0 +1,80 @@
+Imports System.Windows
+
+''' <summary>
+''' The main form. It is never shown: it holds the tray icon and the Print Screen hotkeys, and
+''' lives until Quit.
+''' </summary>
+Public Class bg
+    Private Const WM_HOTKEY As Integer = &H312
+    Private Const MOD_CONTROL As Integer = &H2
+    Private Const VK_SNAPSHOT As Integer = &H2C
+    Private Const HOTKEY_PRINT As Integer = 1
+    Private Const HOTKEY_CONTROL_PRINT As Integer = 2
+
+    ''' <summary>
+    ''' The first request to show the form starts the program instead, and the form stays hidden.
+    ''' The hotkeys are registered here, on a handle made before anything can recreate it.
+    ''' </summary>
+    Protected Overrides Sub SetVisibleCore(value As Boolean)
+        If value AndAlso Not IsHandleCreated Then
+            CreateHandle()
+            AddHandler Application.ApplicationExit, AddressOf Application_ApplicationExit
+            trayIcon.Icon = My.Resources.appIcon
+            trayIcon.Text = My.Application.Info.Title
+            trayIcon.Visible = True
+            If API.RegisterHotKey(Handle, HOTKEY_PRINT, 0, VK_SNAPSHOT) Then
+                API.RegisterHotKey(Handle, HOTKEY_CONTROL_PRINT, MOD_CONTROL, VK_SNAPSHOT)
+                ShowMessage(My.Resources.msg_clickToConfigure)
+            Else
+                ShowMessage(My.Resources.msg_hotkeyClash)
+            End If
+            If My.Settings.ShowHelpOnStart Then
+                My.Settings.ShowHelpOnStart = False
+                ShowHelp()
+            End If
+        End If
+        MyBase.SetVisibleCore(False)
+    End Sub
+
+    ''' <summary>
+    ''' The modifiers come with the message itself, in the low word of LParam.
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg = WM_HOTKEY Then PrintRequest((m.LParam.ToInt32 And MOD_CONTROL) <> 0)
+        MyBase.WndProc(m)
+    End Sub
+
+    Private Sub ShowMessage(text As String)
+        trayIcon.ShowBalloonTip(10000, My.Application.Info.Title, text, ToolTipIcon.Info)
+    End Sub
+
+    ''' <summary>
+    ''' Hiding the icon takes its message down with it.
+    ''' </summary>
+    Public Sub ClearMessage()
+        trayIcon.Visible = False
+        trayIcon.Visible = True
+    End Sub
+
+    Private Sub trayIcon_MouseClick(sender As Object, e As MouseEventArgs) Handles trayIcon.MouseClick
+        If e.Button = MouseButtons.Left Then ShowHelp()
+    End Sub
+
+    Private Sub trayIcon_BalloonTipClicked(sender As Object, e As EventArgs) Handles trayIcon.BalloonTipClicked, showHelpMenuItem.Click
+        ShowHelp()
+    End Sub
+
+    Private Sub quitMenuItem_Click(sender As Object, e As EventArgs) Handles quitMenuItem.Click
+        Quit()
+    End Sub
+
+    ''' <summary>
+    ''' The form is never shown, so nothing closes it: the hotkeys and the icon go when the
+    ''' application exits.
+    ''' </summary>
+    Private Sub Application_ApplicationExit(sender As Object, e As EventArgs)
+        API.UnregisterHotKey(Handle, HOTKEY_PRINT)
+        API.UnregisterHotKey(Handle, HOTKEY_CONTROL_PRINT)
+        trayIcon.Dispose()
+    End Sub
+End Class
