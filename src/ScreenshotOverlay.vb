@@ -38,7 +38,8 @@ Public Class ScreenshotOverlay
     End Sub
 
     ''' <summary>
-    ''' A live capture waits for the overlays to leave the screen before it grabs.
+    ''' A live capture waits for the overlays to leave the screen, and the windows below to
+    ''' repaint, before it grabs.
     ''' </summary>
     Private Sub ScreenshotOverlay_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
         If Not dragging OrElse e.Button <> MouseButtons.Left Then Exit Sub
@@ -51,6 +52,7 @@ Public Class ScreenshotOverlay
             SelectionOverlay.Hide()
             Application.DoEvents()
             Threading.Thread.Sleep(200)
+            Application.DoEvents()
             PrintOutput(Helpers.GrabScreen(rect), rect)
         End If
         PrintEnd()

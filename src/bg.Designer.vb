@@ -54,8 +54,10 @@ Partial Class bg
         '
         Me.ClientSize = New System.Drawing.Size(120, 40)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Location = New System.Drawing.Point(-32000, -32000)
         Me.Name = "bg"
         Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "bg"
         Me.trayMenu.ResumeLayout(False)
         Me.ResumeLayout(False)

@@ -32,6 +32,9 @@ Public Class bg
                 My.Settings.ShowHelpOnStart = False
                 ShowHelp()
             End If
+            ' Mono runs no timers until the main form has been shown once, so it is shown off the
+            ' screen and at once hidden again.
+            MyBase.SetVisibleCore(True)
         End If
         MyBase.SetVisibleCore(False)
     End Sub

@@ -51,9 +51,14 @@ Public Class OutputTests
                     PrintOutput(Ui.Pattern(shot.Width, shot.Height, 1), shot)
                     PrintEnd()
                 End Sub)
-        Assert.True(Ui.Until(Function() Application.OpenForms.Count > 1 AndAlso Application.OpenForms.OfType(Of Form).Any(Function(f) f.Visible AndAlso f.Modal)))
+        Dim dialog As Rectangle
+        Assert.True(Ui.Until(Function()
+                                 Dim shown = Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                                 If shown IsNot Nothing Then dialog = shown.Bounds
+                                 Return shown IsNot Nothing
+                             End Function))
         Threading.Thread.Sleep(500)
-        Ui.Xdo("key ctrl+a type --delay 20 " & target)
+        Ui.Xdo($"mousemove {dialog.X + dialog.Width \ 2} {dialog.Y + dialog.Height \ 2} key ctrl+a type --delay 20 {target}")
         Ui.Xdo("key Return")
         Assert.True(Ui.Until(Function() File.Exists(target) AndAlso Not IsPrinting))
         Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, Image.FromFile(target).RawFormat.Guid)

@@ -22,7 +22,9 @@ Public Class ProgramTests
         Dim psi As New ProcessStartInfo("mono", $"""{exe}"" {args}") With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = home
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        Return Process.Start(psi)
+        Dim started = Process.Start(psi)
+        If args = "" Then Assert.True(Shown("configure"))
+        Return started
     End Function
 
     Private Shared Function Shown(name As String, Optional ms As Integer = 15000) As Boolean
@@ -51,11 +53,8 @@ Public Class ProgramTests
 
     ''' <summary>Starts the program once, so that it keeps its settings, then sets some.</summary>
     Private Sub Settle(ParamArray settings As String())
-        If program Is Nothing Then
-            program = Start()
-            Assert.True(Shown("^Print Screen$"))
-            CaptureAndDiscard()
-        End If
+        If program Is Nothing Then program = Start()
+        CaptureAndDiscard()
         Quit()
         Dim config = Directory.GetFiles(home, "user.config", SearchOption.AllDirectories).Single()
         Dim xml = XDocument.Load(config)
