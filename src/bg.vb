@@ -71,13 +71,15 @@ Public Class bg
         Quit()
     End Sub
 
-    ''' <summary>
-    ''' The form is never shown, so nothing closes it: the hotkeys and the icon go when the
-    ''' application exits.
-    ''' </summary>
-    Private Sub Application_ApplicationExit(sender As Object, e As EventArgs)
+    Private Sub bg_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         API.UnregisterHotKey(Handle, HOTKEY_PRINT)
         API.UnregisterHotKey(Handle, HOTKEY_CONTROL_PRINT)
+    End Sub
+
+    ''' <summary>
+    ''' The icon goes while the display is still there: Mono closes no main form on exit.
+    ''' </summary>
+    Private Sub Application_ApplicationExit(sender As Object, e As EventArgs)
         trayIcon.Dispose()
     End Sub
 End Class

@@ -11,7 +11,7 @@ Public Class ProgramTests
     Private program As Process
 
     Shared Sub New()
-        If Process.GetProcessesByName("trayer").Length = 0 Then
+        If Ui.Xdo("search --class ^trayer$") = "" Then
             Process.Start("trayer", "--edge bottom --align right --widthtype pixel --width 32 --height 32")
             Threading.Thread.Sleep(1000)
         End If
@@ -46,7 +46,10 @@ Public Class ProgramTests
     ''' <summary>Quit from the tray icon's menu, and the message it shows.</summary>
     Private Sub Quit()
         Dim corner = Screen.PrimaryScreen.Bounds
-        Ui.Xdo($"mousemove {corner.Right - 16} {corner.Bottom - 16} click 3 sleep 0.8 key Down Down Return")
+        For attempt = 1 To 3
+            Ui.Xdo($"mousemove {corner.Right - 16} {corner.Bottom - 16} click 3 sleep 1.5 key Down Down Return")
+            If Shown("^OK$", 5000) Then Exit For
+        Next
         Press("OK")
         Assert.True(program.WaitForExit(10000))
     End Sub
