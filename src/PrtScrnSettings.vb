@@ -16,7 +16,8 @@ Public Class PrtScrnSettings
     Public Property Language As String
 
     ''' <summary>
-    ''' The stored language becomes the UI culture here, before any form is created.
+    ''' The stored language becomes the UI culture here, before any form is created, on every
+    ''' thread: a second start's command line arrives through another one.
     ''' </summary>
     Public Sub Load()
         With My.Settings
@@ -30,7 +31,10 @@ Public Class PrtScrnSettings
             SilentMode = .SilentMode
             Language = If(String.IsNullOrWhiteSpace(.language), Nothing, .language)
         End With
-        If Language IsNot Nothing Then Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo(Language)
+        If Language IsNot Nothing Then
+            Globalization.CultureInfo.DefaultThreadCurrentUICulture = New Globalization.CultureInfo(Language)
+            Threading.Thread.CurrentThread.CurrentUICulture = Globalization.CultureInfo.DefaultThreadCurrentUICulture
+        End If
     End Sub
 
     Public Sub Save()

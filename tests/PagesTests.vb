@@ -140,6 +140,7 @@ Public Class PagesTests
             t.Join()
         Next
         My.Settings.language = ""
+        Globalization.CultureInfo.DefaultThreadCurrentUICulture = Nothing
         Assert.StartsWith("欢迎|", seen(0))
         Assert.StartsWith("Welcome|Press Print Screen", seen(1))
         Assert.True(seen(0).Count(Function(ch) ch >= ChrW(&H4E00) AndAlso ch <= ChrW(&H9FFF)) > 10)

@@ -201,8 +201,10 @@ Window WindowFromPoint(POINT p)
     lock_x();
     d = get_query_dpy();
     if (d && XQueryTree(d, DefaultRootWindow(d), &root, &parent, &children, &n)) {
+        /* Over no window the point is on the desktop, the root window, as Windows answers. */
+        found = root;
         /* Children come bottom to top: look from the top down. */
-        for (i = (int)n - 1; i >= 0 && !found; i--) {
+        for (i = (int)n - 1; i >= 0 && found == root; i--) {
             if (!XGetWindowAttributes(d, children[i], &a) || a.map_state != IsViewable
                 || a.class == InputOnly)
                 continue;
