@@ -116,7 +116,11 @@ Public Class ProgramTests
         Press("Open")
         Assert.Equal("X=100,Y=100", BlackBoardAt())
 
-        Settle("AskBeforeOpen", "False")
+        Start("/x").WaitForExit(10000)
+        Assert.True(Shown("^Print Screen$"))
+        Dim place = Ui.Xdo("search --onlyvisible --name ""^Print Screen$"" getwindowgeometry --shell").Split({vbLf}, StringSplitOptions.None)
+        Dim x = CInt(place(1).Substring(2)), y = CInt(place(2).Substring(2))
+        Ui.Xdo($"mousemove {x + 136} {y + 10} click 1 sleep 1 mousemove {x + 40} {y + 196} click 1 sleep 0.5")
         CaptureRegion()
         Assert.Equal("X=100,Y=100", BlackBoardAt())
         Assert.False(Shown("^Open$", 500))
