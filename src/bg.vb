@@ -1,7 +1,7 @@
 Imports System.Windows
 
 ''' <summary>
-''' The main form. It is never shown: it holds the tray icon and the Print Screen hotkeys, and
+''' The main form. It stays hidden: it holds the tray icon and the Print Screen hotkeys, and
 ''' lives until Quit.
 ''' </summary>
 Public Class bg
