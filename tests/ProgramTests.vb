@@ -62,7 +62,8 @@ Public Class ProgramTests
         Dim config = Directory.GetFiles(home, "user.config", SearchOption.AllDirectories).Single()
         Dim xml = XDocument.Load(config)
         For i = 0 To settings.Length - 1 Step 2
-            xml.Descendants("setting").Single(Function(s) s.Attribute("name").Value = settings(i)).Element("value").Value = settings(i + 1)
+            Dim name = settings(i)
+            xml.Descendants("setting").Single(Function(s) s.Attribute("name").Value = name).Element("value").Value = settings(i + 1)
         Next
         xml.Save(config)
         program = Start()

@@ -94,14 +94,6 @@ Public Class Ui
         Run(Sub() f.Close())
     End Sub
 
-    Public Shared Function Screenshot(rect As Rectangle) As Bitmap
-        Dim bmp As New Bitmap(rect.Width, rect.Height, Imaging.PixelFormat.Format24bppRgb)
-        Using g = Graphics.FromImage(bmp)
-            g.CopyFromScreen(rect.Location, Point.Empty, rect.Size)
-        End Using
-        Return bmp
-    End Function
-
     ''' <summary>True when both images hold the same pixels.</summary>
     Public Shared Function SamePixels(a As Bitmap, b As Bitmap) As Boolean
         If a.Size <> b.Size Then Return False
