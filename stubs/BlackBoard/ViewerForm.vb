@@ -71,7 +71,6 @@ Public Class ViewerForm
         _imageLocation = imageLocation
         Text = title
         AutoScroll = True
-        KeyPreview = True
         Dim box As New PictureBox With {.Image = img, .SizeMode = PictureBoxSizeMode.AutoSize, .Location = Point.Empty}
         Controls.Add(box)
         ClientSize = img.Size
@@ -112,11 +111,6 @@ Public Class ViewerForm
         If _activatedOnce Then Return
         _activatedOnce = True
         PlaceImage()
-    End Sub
-
-    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-        MyBase.OnKeyDown(e)
-        If e.KeyCode = Keys.Escape Then Close()
     End Sub
 
 End Class

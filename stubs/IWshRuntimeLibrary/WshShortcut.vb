@@ -9,9 +9,6 @@ Public Class IWshShell_ClassClass
 
     ''' <summary>Returns a shortcut for PathLink; nothing is written until its Save.</summary>
     Public Function CreateShortcut(PathLink As String) As Object
-        If PathLink Is Nothing OrElse Not PathLink.EndsWith(".lnk", StringComparison.OrdinalIgnoreCase) Then
-            Throw New ArgumentException("The shortcut pathname must end with .lnk.")
-        End If
         Return New IWshShortcut_Class(PathLink)
     End Function
 
@@ -59,27 +56,14 @@ Public Class IWshShortcut_Class
         If Arguments <> "" Then flags = flags Or HasArguments
         If iconPath <> "" Then flags = flags Or HasIconLocation
 
-        ' The header copies the target's attributes, times and size when it exists.
-        Dim attributes As Integer = 0, created As Long = 0, accessed As Long = 0, written As Long = 0, size As UInteger = 0
-        If target <> "" AndAlso File.Exists(target) Then
-            Dim fi As New FileInfo(target)
-            attributes = CInt(fi.Attributes) And &HFFFF
-            created = fi.CreationTimeUtc.ToFileTimeUtc()
-            accessed = fi.LastAccessTimeUtc.ToFileTimeUtc()
-            written = fi.LastWriteTimeUtc.ToFileTimeUtc()
-            size = CUInt(fi.Length And &HFFFFFFFFL)   ' the low 32 bits
-        End If
-
         Using ms As New MemoryStream(), w As New BinaryWriter(ms)
             ' ShellLinkHeader, 0x4C bytes.
             w.Write(&H4C)
             w.Write(LinkCLSID.ToByteArray())
             w.Write(flags)
-            w.Write(attributes)
-            w.Write(created)
-            w.Write(accessed)
-            w.Write(written)
-            w.Write(size)
+            w.Write(0)              ' FileAttributes
+            w.Write(New Byte(23) {}) ' CreationTime, AccessTime, WriteTime
+            w.Write(0)              ' FileSize
             w.Write(iconIndex)
             w.Write(1)              ' ShowCommand: SW_SHOWNORMAL
             w.Write(CShort(0))      ' HotKey
@@ -138,7 +122,6 @@ Public Class IWshShortcut_Class
 
     ''' <summary>A StringData entry: a 16-bit character count, then UTF-16LE text without a terminator.</summary>
     Private Shared Sub WriteStringData(w As BinaryWriter, s As String)
-        If s.Length > UShort.MaxValue Then Throw New PathTooLongException("A shortcut string is longer than 65535 characters.")
         w.Write(CUShort(s.Length))
         w.Write(Encoding.Unicode.GetBytes(s))
     End Sub
