@@ -10,6 +10,7 @@ Public Class bg
     Private Const VK_SNAPSHOT As Integer = &H2C
     Private Const HOTKEY_PRINT As Integer = 1
     Private Const HOTKEY_CONTROL_PRINT As Integer = 2
+    Private messageUp As Boolean
 
     ''' <summary>
     ''' The first request to show the form starts the program instead, and the form stays hidden.
@@ -48,13 +49,17 @@ Public Class bg
     End Sub
 
     Private Sub ShowMessage(text As String)
+        messageUp = True
         trayIcon.ShowBalloonTip(10000, My.Application.Info.Title, text, ToolTipIcon.Info)
     End Sub
 
     ''' <summary>
-    ''' Hiding the icon takes its message down with it.
+    ''' Hiding the icon takes its message down with it. Only while a message may be up: each
+    ''' re-dock can leave the icon a pixel wide in some trays.
     ''' </summary>
     Public Sub ClearMessage()
+        If Not messageUp Then Return
+        messageUp = False
         trayIcon.Visible = False
         trayIcon.Visible = True
     End Sub

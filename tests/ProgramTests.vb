@@ -43,13 +43,13 @@ Public Class ProgramTests
         Assert.False(Shown("^ScreenshotOverlay$", 1000))
     End Sub
 
-    ''' <summary>Quit from the tray icon's menu, and the message it shows.</summary>
+    ''' <summary>
+    ''' Quit from the tray icon's menu, and the message it shows. The menu opens above and to the
+    ''' left of the pointer, Quit at its bottom.
+    ''' </summary>
     Private Sub Quit()
         Dim corner = Screen.PrimaryScreen.Bounds
-        For attempt = 1 To 3
-            Ui.Xdo($"mousemove {corner.Right - 16} {corner.Bottom - 16} click 3 sleep 1.5 key Down Down Return")
-            If Shown("^OK$", 5000) Then Exit For
-        Next
+        Ui.Xdo($"mousemove {corner.Right - 16} {corner.Bottom - 16} click 3 sleep 1.5 mousemove {corner.Right - 116} {corner.Bottom - 28} sleep 0.3 click 1")
         Press("OK")
         Assert.True(program.WaitForExit(10000))
     End Sub
@@ -73,8 +73,11 @@ Public Class ProgramTests
     Public Sub StartsHiddenWithItsHotkeysShowsWelcomeOnceAndQuitsFromTheTray()
         program = Start()
         Assert.True(Shown("^Print Screen$"))
-        Assert.False(Shown("^bg$", 500))
-        CaptureAndDiscard()
+        For capture = 1 To 6 ' the icon stays in the tray, at its size, after a dozen captures
+            CaptureAndDiscard()
+            Ui.Xdo("mousemove 640 300 key ctrl+Print sleep 1")
+        Next
+        Assert.False(Shown("^bg$", 500)) ' after start, which shows it off the screen for a moment
         Quit()
         Assert.Contains("<value>False</value>", File.ReadAllText(Directory.GetFiles(home, "user.config", SearchOption.AllDirectories).Single()))
 
