@@ -68,7 +68,7 @@ Module GlobalModule
                 HighlightScreen(forgroundRect)
             Else
                 SelectionOverlay.FlashOnce()
-                SelectionOverlay.DesktopBounds = forgroundRect
+                SelectionOverlay.Bounds = forgroundRect
             End If
             PrintEnd()
             Exit Sub
@@ -116,7 +116,7 @@ Module GlobalModule
         If discard Then resultImage = Nothing : SelectionOverlay.Close() Else SelectionOverlay.CloseAfterwards() 'Reset image if discarding, else close the selection box
 
         If resultImage IsNot Nothing Then
-            ' Any failure from here on ends the chain silently. The reset at the end still runs.
+            ' Any failure from here on ends the chain with a message. The reset at the end still runs.
             Try
                 Clipboard.SetImage(resultImage) 'Set image to clipboard
 
@@ -126,11 +126,16 @@ Module GlobalModule
                         dia.Filter = "JPG|*.jpg|PNG|*.png|GIF|*.gif|BMP|*.bmp|All files|*.*"
                         If dia.ShowDialog(bg) = DialogResult.OK Then
                             Try
-                                ' FilterIndex is 1-based, and only entry 1 (JPG) passes an
-                                ' explicit format.
+                                ' FilterIndex is 1-based; each image entry passes its own format.
                                 Select Case dia.FilterIndex
                                     Case 1
                                         resultImage.Save(dia.FileName, Imaging.ImageFormat.Jpeg)
+                                    Case 2
+                                        resultImage.Save(dia.FileName, Imaging.ImageFormat.Png)
+                                    Case 3
+                                        resultImage.Save(dia.FileName, Imaging.ImageFormat.Gif)
+                                    Case 4
+                                        resultImage.Save(dia.FileName, Imaging.ImageFormat.Bmp)
                                     Case Else
                                         resultImage.Save(dia.FileName)
                                 End Select
@@ -166,12 +171,12 @@ Module GlobalModule
                             ' /loc:100:50.
                             Process.Start(Application.StartupPath & "\BlackBoard.exe", """" & fnm & """ /t /loc:" & resultRect.X & ":" & resultRect.Y)
                         Catch ex As Exception
-
+                            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                         End Try
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
         End If
 

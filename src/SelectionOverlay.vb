@@ -16,7 +16,7 @@ Public Class SelectionOverlay
         End Get
         Set(ByVal value As Rectangle)
             value.Inflate(3, 3)
-            DesktopBounds = value
+            Bounds = value
         End Set
     End Property
 
