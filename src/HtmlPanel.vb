@@ -15,7 +15,7 @@ Public Class HtmlPanel
 
     Public Sub New()
         MyBase.New()
-        Me.SetStyle(ControlStyles.[Selectable] Or ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.SupportsTransparentBackColor Or ControlStyles.ResizeRedraw, True)
+        Me.SetStyle(ControlStyles.Selectable Or ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.SupportsTransparentBackColor Or ControlStyles.ResizeRedraw, True)
         c = New InitialContainer()
     End Sub
 
@@ -37,13 +37,13 @@ Public Class HtmlPanel
     Private Sub MeasureBounds()
         ' Bounds come from the client area before measuring; the measured size then sets the
         ' scroll range.
-        CType(c, CssBox).SetBounds(ClientRectangle)
+        c.SetBounds(ClientRectangle)
 
         Using g = CreateGraphics()
             c.MeasureBounds(g)
         End Using
 
-        AutoScrollMinSize = CType(c, CssBox).Size.ToSize()
+        AutoScrollMinSize = c.Size.ToSize()
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -54,7 +54,7 @@ Public Class HtmlPanel
         c.ScrollOffset = AutoScrollPosition
 
         e.Graphics.TextRenderingHint = TextRenderingHint.ClearTypeGridFit
-        CType(c, CssBox).Paint(e.Graphics)
+        c.Paint(e.Graphics)
     End Sub
 
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
@@ -92,7 +92,7 @@ Public Class HtmlPanel
 
             If Rectangle.Round(c.LinkRegions(box)).Contains(e.Location) Then
                 ' A link without href passes an empty string.
-                CssValue.[GoLink](box.GetAttribute("href", [String].Empty))
+                CssValue.GoLink(box.GetAttribute("href", String.Empty))
                 Return
             End If
         Next
