@@ -20,7 +20,7 @@ Public Class SelectionOverlay
         End Set
     End Property
 
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles closeTimer.Tick
+    Private Sub closeTimer_Tick(sender As Object, e As EventArgs) Handles closeTimer.Tick
         Me.Close()
     End Sub
 
