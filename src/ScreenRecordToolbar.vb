@@ -23,9 +23,8 @@ Public Class ScreenRecordToolbar
                 New RecordPresetEntry With {.name = "640x360", .size = New Size(640, 360)},
                 New RecordPresetEntry With {.name = "Full Screen", .bounds = vs, .size = vs.Size}
             }
-        Dim s = Screen.AllScreens
-        For Each i In s
-            predefinedSizes.Add(New RecordPresetEntry With {.name = CStr(IIf(i.Primary, "Primary Screen", i.DeviceName)), .bounds = i.Bounds, .size = i.Bounds.Size})
+        For Each scr In Screen.AllScreens
+            predefinedSizes.Add(New RecordPresetEntry With {.name = CStr(IIf(scr.Primary, "Primary Screen", scr.DeviceName)), .bounds = scr.Bounds, .size = scr.Bounds.Size})
         Next
         ' Custom comes first, so the initial selection leaves the designer's 640 x 360 in place.
         Me.recPreset.DataSource = predefinedSizes
