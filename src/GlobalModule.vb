@@ -34,7 +34,7 @@ Module GlobalModule
     End Sub
 
     ''' <summary>
-    ''' Higherlight specified screen
+    ''' Highlight specified screen
     ''' </summary>
     ''' <param name="rect">The screen location</param>
     Private Sub HighlightScreen(rect As Rectangle)
